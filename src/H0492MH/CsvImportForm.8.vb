@@ -187,6 +187,22 @@ Partial Public Class CsvImportForm
     End Sub
 
     ''' <summary>
+    ''' Removes the backup files of earlier runs (name_yyyyMMdd.csv in the folder of entry 202) dated
+    ''' more days before today than that entry's third field gives; 0 keeps them all.
+    ''' </summary>
+    Private Sub SubOK_FIle_Delete()
+        Dim intDays As Integer = gudt項目Data(202).intFlag
+        Dim dtmFile As Date
+
+        If intDays = 0 OrElse Directory.Exists(gudt項目Data(202).strDummy) = False Then Exit Sub
+        For Each strFile As String In Directory.GetFiles(gudt項目Data(202).strDummy, gudt項目Data(202).strName & "_*.csv")
+            If Date.TryParseExact(Strings.Right(Path.GetFileNameWithoutExtension(strFile), 8), "yyyyMMdd", Nothing, Globalization.DateTimeStyles.None, dtmFile) Then
+                If dtmFile < Today.AddDays(-intDays) Then File.Delete(strFile)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Every field is a String, including dates, numbers and codes, so callers must convert them.
     ''' </summary>
     Public Structure XmlData

@@ -461,11 +461,11 @@ Partial Public Class FrmH0492MH_変更
 
         Dim bytByteData() As Byte '取得したバイト配列
         Dim intDataByte As Integer 'データのバイト
-        Dim Shift_JIS As Text.Encoding
+        Dim Shift_JIS As System.Text.Encoding
 
         Fnc文字列 = ""
         'XMLの暗号コードの設定
-        Shift_JIS = Text.Encoding.GetEncoding("shift_jis")
+        Shift_JIS = System.Text.Encoding.GetEncoding("shift_jis")
         intDataByte = Shift_JIS.GetByteCount(strdata)
 
         bytByteData = Shift_JIS.GetBytes(strdata)

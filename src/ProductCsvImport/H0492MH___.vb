@@ -1,17 +1,8 @@
 Option Explicit On
 
-Namespace ProductCsvImport
+Namespace H0492MH
 Partial Public Class FrmH0492MH_変更
     Inherits System.Windows.Forms.Form
-
-    Friend WithEvents ValueBox66 As NnsTextBox.NnsTextBox
-    Friend WithEvents ValueBox65 As NnsTextBox.NnsTextBox
-    Friend WithEvents ValueBox64 As NnsTextBox.NnsTextBox
-    Friend WithEvents ValueBox63 As NnsTextBox.NnsTextBox
-    Friend WithEvents ValueBox62 As NnsTextBox.NnsTextBox
-    Friend WithEvents ValueBox61 As NnsTextBox.NnsTextBox
-    Friend WithEvents CntFP As cntFkeyPanel.cntFkeyPanel
-    Friend WithEvents CntHP As cntHaedPanel.cntHeadPanel
 
 #Region " 手動処理 "
     '************************************************************************************************
