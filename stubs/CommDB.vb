@@ -155,7 +155,7 @@ Namespace CommonLib
         End Sub
 
         ''' <summary>Open dialog for a file named like mstrCSV_Raed_Name. Status 0 chosen, 1 cancelled,
-        ''' 2 missing, 3 another name.</summary>
+        ''' 2 missing, 3 another name (told in a message).</summary>
         Public Sub pfcCSV_READ_Main()
             Using dlg As New OpenFileDialog
                 dlg.Title = mstrCSV_Read_Title
@@ -165,6 +165,7 @@ Namespace CommonLib
                 If dlg.ShowDialog() <> DialogResult.OK Then
                     mintCSV_Read_Status = 1
                 ElseIf Not (Path.GetFileName(dlg.FileName).ToUpper Like mstrCSV_Raed_Name.ToUpper) Then
+                    MsgBox("対象外のファイル : " & Path.GetFileName(dlg.FileName) & " が選択されました。")
                     mintCSV_Read_Status = 3
                 ElseIf Not File.Exists(dlg.FileName) Then
                     mintCSV_Read_Status = 2

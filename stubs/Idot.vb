@@ -62,10 +62,17 @@ Namespace CommonLib
         Public mintM_udt_Max As Integer
         Public mudtKey As udtKEY
 
-        ''' <summary>Inserts lines 1 to mintM_udt_Max with the key in one transaction.</summary>
+        ''' <summary>Inserts lines 1 to mintM_udt_Max with the key in one transaction. Each write is one
+        ''' slip: its lines get the key's SEQ, or the next free SEQ when the key has none.</summary>
         Public Function FncIdotz_Insert_Syori() As Boolean
             Using trn As SqliteTransaction = mcnnMate.BeginTransaction()
                 Try
+                    If mudtKey.intSEQ = 0 Then
+                        Using cmd As SqliteCommand = fncCommand(mcnnMate, "SELECT IFNULL(MAX(SEQ), 0) + 1 FROM IDOTZ")
+                            cmd.Transaction = trn
+                            mudtKey.intSEQ = CInt(cmd.ExecuteScalar())
+                        End Using
+                    End If
                     For intI As Integer = 1 To mintM_udt_Max
                         With mudtM(intI)
                             Using cmd As SqliteCommand = fncCommand(mcnnMate,

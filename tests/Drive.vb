@@ -100,23 +100,51 @@ Public Class Drive
         Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) frm.Visible)
     End Function
 
-    ''' <summary>A new database, and the program's default definition with its read, OK and NG
-    ''' folders in a new temp folder, whose path it returns.</summary>
-    Public Shared Function Prepare() As String
+    Public Shared ReadOnly Property Definition As String = Path.Combine(Bin, "INI", "H0492MT_振替CSV取込.xml")
+
+    ''' <summary>The shipped settings, a new database (with the statements run on its sample data),
+    ''' and the program's default definition with its read, OK and NG folders in a new temp folder,
+    ''' whose path it returns.</summary>
+    Public Shared Function Prepare(ByVal ParamArray strSQL() As String) As String
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "h0492mh-" & Guid.NewGuid().ToString("N"))
-        Dim strDef As String = Path.Combine(Bin, "INI", "H0492MT_振替CSV取込.xml")
-        Dim enc As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
+        File.Copy(Path.Combine(Bin, "Settings.xml"), Path.Combine(Bin, "INI", "Settings.xml"), True)
         File.Delete(Path.Combine(Bin, "Mate.db"))
+        If strSQL.Length > 0 Then
+            Query(File.ReadAllText(Path.Combine(Bin, "Schema.sql")) & String.Join(";", strSQL))
+        End If
         For Each strSub As String In {"READ", "OK", "NG"}
             Directory.CreateDirectory(Path.Combine(strDir, strSub))
         Next
         Using frm As New CsvImportForm
-            frm.mstrXml画面定義_File = strDef
+            frm.mstrXml画面定義_File = Definition
             Invoke(frm, "subXML_NoFile")
         End Using
-        File.WriteAllText(strDef, File.ReadAllText(strDef, enc).Replace("c:\Mate\READ_FILE", strDir & "/READ") _
-                          .Replace("c:\Mate\READ_OK_FILE", strDir & "/OK").Replace("c:\Mate\READ_NG_FILE", strDir & "/NG"), enc)
+        EditDefinition("c:\Mate\READ_FILE", strDir & "/READ")
+        EditDefinition("c:\Mate\READ_OK_FILE", strDir & "/OK")
+        EditDefinition("c:\Mate\READ_NG_FILE", strDir & "/NG")
         Return strDir
+    End Function
+
+    ''' <summary>Replaces text in the definition file (Shift_JIS).</summary>
+    Public Shared Sub EditDefinition(ByVal strOld As String, ByVal strNew As String)
+        Dim enc As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
+        File.WriteAllText(Definition, File.ReadAllText(Definition, enc).Replace(strOld, strNew), enc)
+    End Sub
+
+    ''' <summary>Runs SQL on the program's database and gives the rows, fields joined by commas.</summary>
+    Public Shared Function Query(ByVal strSQL As String) As List(Of String)
+        Dim lst As New List(Of String)
+        Using cnn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(Bin, "Mate.db"))
+            cnn.Open()
+            Using rdr = New Mono.Data.Sqlite.SqliteCommand(strSQL, cnn).ExecuteReader()
+                Do
+                    While rdr.Read()
+                        lst.Add(String.Join(",", Enumerable.Range(0, rdr.FieldCount).Select(Function(i) rdr(i).ToString())))
+                    End While
+                Loop While rdr.NextResult()
+            End Using
+        End Using
+        Return lst
     End Function
 
     ''' <summary>Sets the process's command line as Mono keeps it. The test host runs from the SDK's
@@ -132,6 +160,8 @@ Public Class Drive
         Dim handler As Threading.ThreadExceptionEventHandler = Sub(s, e) Fail(e.Exception)
         Dim strLine() As String = {Path.Combine(Bin, "App.exe")}.Concat(strArgs).ToArray()
         mono_runtime_set_main_args(strLine.Length, strLine)
+        ' A new process starts with it off; a start with the argument 1 only ever turns it on.
+        gblnAutoRun = False
         AddHandler Application.ThreadException, handler
         Try
             Schedule()

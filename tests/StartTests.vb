@@ -1,17 +1,16 @@
 Public Class StartTests
     <Fact>
     Public Sub StartShowsStaffFromDatabaseAndWritesDefaultDefinition()
-        Dim strDef As String = Path.Combine(Drive.Bin, "INI", "H0492MT_振替CSV取込.xml")
         Dim strHeader As String = Nothing
         Drive.Prepare()
-        File.Delete(strDef)
+        File.Delete(Drive.Definition)
         Dim d As New Drive
         d.OnMain(Sub(frm)
                      strHeader = frm.CntHP.mcntHP_NAME(8) & " " & frm.CntHP.mcntHP_NAME(9)
                      Drive.Press(frm, Keys.F1)
                  End Sub).Run()
         Assert.Equal("1 山田 太郎", strHeader)
-        Assert.True(File.Exists(strDef))
+        Assert.True(File.Exists(Drive.Definition))
     End Sub
 
     <Fact>
@@ -25,5 +24,25 @@ Public Class StartTests
         d.OnMain(Sub(frm) Drive.Press(frm, Keys.F1)).Run()
         Assert.False(File.Exists(strOld))
         Assert.True(File.Exists(strRecent))
+    End Sub
+    <Fact>
+    Public Sub ShiftF1PicksStaffBehindTheirPasswordAndCloseWritesThemBack()
+        Dim strHeader As String = Nothing
+        Dim subPick As Action(Of frmMASTER_GET.mfrmMASTER_GET) = Sub(frm)
+                                                                     frm.Controls.OfType(Of ListView)().First().Items(1).Selected = True
+                                                                     Drive.Press(frm, Keys.Enter)
+                                                                 End Sub
+        Drive.Prepare()
+        Dim d As New Drive
+        d.OnMain(Sub(frm) Drive.Press(frm, Keys.ShiftKey, Keys.F1 Or Keys.Shift)) _
+         .OnForm(subPick).AnswerPassword("1").Answer() _
+         .OnForm(subPick).AnswerPassword("1234") _
+         .OnMain(Sub(frm)
+                     strHeader = frm.CntHP.mcntHP_NAME(8) & " " & frm.CntHP.mcntHP_NAME(9)
+                     Drive.Press(frm, Keys.F1)
+                 End Sub).Run()
+        Assert.Equal({"パスワードが違います。担当者入力できません"}, d.Messages)
+        Assert.Equal("00002 佐藤 花子", strHeader)
+        Assert.Contains("<Xml担当者>00002</Xml担当者>", File.ReadAllText(Path.Combine(Drive.Bin, "INI", "Settings.xml")))
     End Sub
 End Class

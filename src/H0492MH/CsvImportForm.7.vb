@@ -602,13 +602,13 @@ Partial Public Class CsvImportForm
         End If
 
         If Fnc実行処理_Main = True Then
-            ' In auto-run mode no message box is shown, and the form closes after logging.
+            ' In auto-run mode no message box is shown; the Shown handler logs the end and closes
+            ' the form, whose closing releases gobjCommDB.
             If gblnAutoRun <> True Then                'ADD 2021/12/01
                 MsgBox("実行処理を終了しました。")                              'H13/07/12
                 gobjCommDB.psbログ出力("実行処理を終了しました。")
             Else
                 gobjCommDB.psbログ出力("実行処理を終了しました。")
-                Me.Close()
             End If
 
         Else
@@ -617,7 +617,6 @@ Partial Public Class CsvImportForm
                 gobjCommDB.psbログ出力("実行中にエラーが発生しました。")
             Else
                 gobjCommDB.psbログ出力("実行中にエラーが発生しました。")
-                Me.Close()
             End If
         End If
 
