@@ -75,7 +75,7 @@ Namespace GrapeCity.ActiveReports.Export.Pdf.Section
             lstObjects.Add("<< /Type /Catalog /Pages 2 0 R >>")
             lstObjects.Add("<< /Type /Pages /Kids [" & strKids.ToString() & "] /Count " & intPages & " >>")
             lstObjects.Add("<< /Type /Font /Subtype /Type0 /BaseFont /MS-Gothic /Encoding /Identity-H /DescendantFonts [4 0 R] /ToUnicode 6 0 R >>")
-            lstObjects.Add("<< /Type /Font /Subtype /CIDFontType2 /BaseFont /MS-Gothic /CIDSystemInfo << /Registry (Adobe) /Ordering (Identity) /Supplement 0 >> /FontDescriptor 5 0 R /DW 1000 >>")
+            lstObjects.Add("<< /Type /Font /Subtype /CIDFontType2 /BaseFont /MS-Gothic /CIDSystemInfo << /Registry (Adobe) /Ordering (Identity) /Supplement 0 >> /FontDescriptor 5 0 R /DW 1000 /W [32 126 500 65377 65439 500] >>")
             lstObjects.Add("<< /Type /FontDescriptor /FontName /MS-Gothic /Flags 4 /FontBBox [0 -140 1000 880] /ItalicAngle 0 /Ascent 880 /Descent -120 /CapHeight 700 /StemV 80 >>")
             Dim strMap As New StringBuilder("/CIDInit /ProcSet findresource begin 12 dict begin begincmap /CIDSystemInfo << /Registry (Adobe) /Ordering (UCS) /Supplement 0 >> def /CMapName /Adobe-Identity-UCS def /CMapType 2 def" & vbLf & "1 begincodespacerange <0000> <FFFF> endcodespacerange" & vbLf)
             Dim lstChars As List(Of Char) = String.Concat(lstLines).Distinct().ToList()
