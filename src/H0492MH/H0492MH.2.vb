@@ -293,7 +293,7 @@ Partial Public Class FrmH0492MH_変更
                 If gobjCommDB.mstrCSV_Write_Name = Nothing Then
                 Else
 
-                    intP = .FileName.LastIndexOf("\")
+                    intP = .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar)
                     strDD = .FileName.Substring(intP + 1)
 
                     ' Both sides are upper-cased because Like compares case-sensitively under the
@@ -605,7 +605,7 @@ Partial Public Class FrmH0492MH_変更
 
                 Else
 
-                    intP = .FileName.LastIndexOf("\")
+                    intP = .FileName.LastIndexOf(IO.Path.DirectorySeparatorChar)
                     strDD = .FileName.Substring(intP + 1)
 
                     ' Only a name matching the read pattern, compared upper-cased, is accepted.

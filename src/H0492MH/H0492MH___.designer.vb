@@ -90,11 +90,11 @@ Partial Class FrmH0492MH_変更
         Me.CntHP = New cntHaedPanel.cntHeadPanel With {.Name = "CntHP", .Bounds = New Rectangle(0, 0, 1012, 84), .TabStop = False}
         Me.CntFP = New cntFkeyPanel.cntFkeyPanel With {.Name = "CntFP", .Bounds = New Rectangle(0, 620, 1012, 100), .TabStop = False}
         Me.HeaderLabel = New Label With {.Name = "HeaderLabel", .Text = "名称", .Bounds = New Rectangle(8, 94, 50, 20)}
-        Me.txtName = New NnsTextBox.NnsTextBox With {.Name = "txtName", .Bounds = New Rectangle(60, 90, 280, 20)}
-        Me.ChkSyobetu = New CheckBox With {.Name = "ChkSyobetu", .Text = "種別の行", .Bounds = New Rectangle(360, 90, 90, 22)}
+        Me.txtName = New NnsTextBox.NnsTextBox With {.Name = "txtName", .TabIndex = 0, .Bounds = New Rectangle(60, 90, 280, 20)}
+        Me.ChkSyobetu = New CheckBox With {.Name = "ChkSyobetu", .TabIndex = 0, .Text = "種別の行", .Bounds = New Rectangle(360, 90, 90, 22)}
         Me.Label1 = New Label With {.Name = "Label1", .Text = "種別", .Bounds = New Rectangle(452, 94, 40, 20)}
-        Me.txtSyubetu_Nm = New NnsTextBox.NnsTextBox With {.Name = "txtSyubetu_Nm", .Bounds = New Rectangle(494, 90, 200, 20)}
-        Me.ChkHeder = New CheckBox With {.Name = "ChkHeder", .Text = "ヘダーの行", .Bounds = New Rectangle(714, 90, 100, 22)}
+        Me.txtSyubetu_Nm = New NnsTextBox.NnsTextBox With {.Name = "txtSyubetu_Nm", .TabIndex = 0, .Bounds = New Rectangle(494, 90, 200, 20)}
+        Me.ChkHeder = New CheckBox With {.Name = "ChkHeder", .TabIndex = 0, .Text = "ヘダーの行", .Bounds = New Rectangle(714, 90, 100, 22)}
         Me.Label2 = New Label With {.Name = "Label2", .Text = "ＣＳＶ項目", .Bounds = New Rectangle(8, 122, 120, 20)}
         Me.Label3 = New Label With {.Name = "Label3", .Text = "使用：取り込む項目　列：ＣＳＶの列番号　確認：マスター確認", .Bounds = New Rectangle(260, 122, 500, 20)}
         Me.Controls.AddRange({Me.CntHP, Me.CntFP, Me.HeaderLabel, Me.txtName, Me.ChkSyobetu, Me.Label1, Me.txtSyubetu_Nm, Me.ChkHeder, Me.Label2, Me.Label3})
