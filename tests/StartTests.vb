@@ -45,4 +45,18 @@ Public Class StartTests
         Assert.Equal("00002 佐藤 花子", strHeader)
         Assert.Contains("<Xml担当者>00002</Xml担当者>", File.ReadAllText(Path.Combine(Drive.Bin, "INI", "Settings.xml")))
     End Sub
+    <Fact>
+    Public Sub F3ResetsTheScreen()
+        Dim blnReset As Boolean
+        Drive.Prepare()
+        Dim d As New Drive
+        d.OnMain(Sub(frm)
+                     frm.rbnERROff.Checked = True
+                     frm.lblRead_Co.Text = "9"
+                     Drive.Press(frm, Keys.F3)
+                     blnReset = frm.ErrorOnRadioButton.Checked AndAlso frm.lblRead_Co.Text = ""
+                     Drive.Press(frm, Keys.F1)
+                 End Sub).Run()
+        Assert.True(blnReset)
+    End Sub
 End Class

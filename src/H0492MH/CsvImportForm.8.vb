@@ -156,7 +156,7 @@ Partial Public Class CsvImportForm
 
         ' Fkey must already hold at least 22 entries, because index 21 is set below.
         Fkey(1) = True          '一覧
-        Fkey(3) = False          '詳細
+        Fkey(3) = True          '詳細
         Fkey(5) = False          '確定
         Fkey(6) = False         '取消
         Fkey(7) = False          '削除
