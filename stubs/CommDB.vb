@@ -154,12 +154,18 @@ Namespace CommonLib
                                Format(Now, "yyyy/MM/dd HH:mm:ss") & "," & strLine & vbCrLf)
         End Sub
 
+        ''' <summary>The folder a dialog opens at: the given one, else the program folder (Mono's dialog
+        ''' hangs on a remembered folder that no longer exists).</summary>
+        Private Function fncDialog_Dir(ByVal strPath As String) As String
+            Return If(Directory.Exists(If(strPath, "")), strPath, mstrPATH)
+        End Function
+
         ''' <summary>Open dialog for a file named like mstrCSV_Raed_Name. Status 0 chosen, 1 cancelled,
         ''' 2 missing, 3 another name (told in a message).</summary>
         Public Sub pfcCSV_READ_Main()
             Using dlg As New OpenFileDialog
                 dlg.Title = mstrCSV_Read_Title
-                dlg.InitialDirectory = mstrCSV_Read_Path
+                dlg.InitialDirectory = fncDialog_Dir(mstrCSV_Read_Path)
                 dlg.Filter = "ファイル(" & mstrCSV_Raed_Name & ")|" & mstrCSV_Raed_Name
                 dlg.CheckFileExists = False
                 If dlg.ShowDialog() <> DialogResult.OK Then
@@ -182,7 +188,7 @@ Namespace CommonLib
         Public Sub pfcCSV_Write_Main()
             Using dlg As New SaveFileDialog
                 dlg.Title = mstrCSV_Write_Title
-                dlg.InitialDirectory = mstrCSV_Write_Path
+                dlg.InitialDirectory = fncDialog_Dir(mstrCSV_Write_Path)
                 dlg.FileName = mstrCSV_Write_Name
                 dlg.Filter = mstrCSV_Write_Filter
                 If dlg.ShowDialog() <> DialogResult.OK Then

@@ -15,6 +15,13 @@ Public Class Drive
 
     Public Shared ReadOnly Property Bin As String = AppDomain.CurrentDomain.BaseDirectory
 
+    ''' <summary>The folder of this run's files, emptied when the tests start.</summary>
+    Public Shared ReadOnly Property Temp As String = Path.Combine(Path.GetTempPath(), "h0492mh-tests")
+
+    Shared Sub New()
+        If Directory.Exists(Temp) Then Directory.Delete(Temp, True)
+    End Sub
+
     Public Shared ReadOnly Property Main As CsvImportForm
         Get
             Return Application.OpenForms.OfType(Of CsvImportForm)().FirstOrDefault()
@@ -100,13 +107,16 @@ Public Class Drive
         Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) frm.Visible)
     End Function
 
+    ''' <summary>The heading line of a CSV file for the default definition.</summary>
+    Public Const Head As String = "処理日付,店舗,先店舗,区分,伝票日付,伝票番号,商品,数量,原価,売価,振替種別"
+
     Public Shared ReadOnly Property Definition As String = Path.Combine(Bin, "INI", "H0492MT_振替CSV取込.xml")
 
     ''' <summary>The shipped settings, a new database (with the statements run on its sample data),
     ''' and the program's default definition with its read, OK and NG folders in a new temp folder,
     ''' whose path it returns.</summary>
     Public Shared Function Prepare(ByVal ParamArray strSQL() As String) As String
-        Dim strDir As String = Path.Combine(Path.GetTempPath(), "h0492mh-" & Guid.NewGuid().ToString("N"))
+        Dim strDir As String = Path.Combine(Temp, Guid.NewGuid().ToString("N"))
         File.Copy(Path.Combine(Bin, "Settings.xml"), Path.Combine(Bin, "INI", "Settings.xml"), True)
         File.Delete(Path.Combine(Bin, "Mate.db"))
         If strSQL.Length > 0 Then

@@ -1,11 +1,9 @@
 Public Class ErrorOutputTests
-    Private Const Head As String = "処理日付,店舗,先店舗,区分,伝票日付,伝票番号,商品,数量,原価,売価,振替種別"
-
     ''' <summary>Reads a file of one good row and two error rows (unknown store, bad JAN), then runs
     ''' the steps on the main window.</summary>
     Private Shared Function ReadWithErrors() As Drive
         Dim strDir As String = Drive.Prepare()
-        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Head,
+        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Drive.Head,
             "20261215,1,2,11,20261215,1001,4901234567894,3,1000,2000,1",
             "20261215,9,2,11,20261215,1002,4901234567894,3,1000,2000,1",
             "20261215,1,2,11,20261215,1003,4901234567890,3,1000,2000,1"})
@@ -20,7 +18,7 @@ Public Class ErrorOutputTests
 
     <Fact>
     Public Sub F8WritesTheErrorRowsToTheChosenCsvAndTellsCancelAndWrongExtension()
-        Dim strOut As String = Path.Combine(Path.GetTempPath(), "h0492mh-" & Guid.NewGuid().ToString("N") & ".csv")
+        Dim strOut As String = Path.Combine(Drive.Temp, Guid.NewGuid().ToString("N") & ".csv")
         Dim lstMsg As New List(Of String)
         ReadWithErrors().OnMain(Sub(frm) Drive.Press(frm, Keys.F8)).AnswerFile(Nothing) _
             .OnMain(Sub(frm)
@@ -39,7 +37,7 @@ Public Class ErrorOutputTests
         Assert.Equal({"振替ＣＳＶ取込処理(H0492MH)", "", "ライン,処理日,区分,店舗,先店舗,伝票番号,行,商品,",
                       "2,20261215,9,0,1002,0,4901234567894,未処理エラー,,移動元店舗(9),",
                       "3,20261215,1,0,1003,0,4901234567890,処理エラー,,商品(4901234567890),"}, File.ReadAllLines(strOut))
-        Assert.Contains("<XmlCSV_WRITE_PATHLast>" & Path.GetTempPath().TrimEnd("/"c) & "</XmlCSV_WRITE_PATHLast>",
+        Assert.Contains("<XmlCSV_WRITE_PATHLast>" & Drive.Temp & "</XmlCSV_WRITE_PATHLast>",
                         File.ReadAllText(Path.Combine(Drive.Bin, "INI", "Settings.xml")))
     End Sub
 
@@ -72,7 +70,7 @@ Public Class ErrorOutputTests
 
     <Fact>
     Public Sub F7SavesTheErrorListAsPdf()
-        Dim strPdf As String = Path.Combine(Path.GetTempPath(), "h0492mh-" & Guid.NewGuid().ToString("N") & ".PDF")
+        Dim strPdf As String = Path.Combine(Drive.Temp, Guid.NewGuid().ToString("N") & ".PDF")
         ReadWithErrors().OnMain(Sub(frm) Drive.Press(frm, Keys.F7)).AnswerFile(strPdf) _
             .OnMain(Sub(frm) Drive.Press(frm, Keys.F1)).Run()
         Dim strPdfText As String = File.ReadAllText(strPdf)

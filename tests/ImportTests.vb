@@ -1,6 +1,4 @@
 Public Class ImportTests
-    Private Const Head As String = "処理日付,店舗,先店舗,区分,伝票日付,伝票番号,商品,数量,原価,売価,振替種別"
-
     ''' <summary>A row of the default definition's eleven columns.</summary>
     Private Shared Function Row(ByVal intDenp As Integer, Optional ByVal strKosu As String = "3", Optional ByVal strTenpo As String = "1",
                                 Optional ByVal strDate As String = "20261215", Optional ByVal strJAN As String = "4901234567894",
@@ -14,7 +12,7 @@ Public Class ImportTests
         Dim strCsv As String = Path.Combine(strDir, "OTHER.CSV")
         Dim strShown As String = Nothing
         Dim strCount As String = Nothing
-        File.WriteAllLines(strCsv, {Head, Row(1001)})
+        File.WriteAllLines(strCsv, {Drive.Head, Row(1001)})
         Dim d As New Drive
         d.OnMain(Sub(frm) Drive.Press(frm, Keys.F11)).AnswerFile(Path.Combine(strDir, "x.txt")).Answer() _
          .OnMain(Sub(frm) Drive.Press(frm, Keys.F11)).AnswerFile(strCsv) _
@@ -34,7 +32,7 @@ Public Class ImportTests
         Dim strDir As String = Drive.Prepare()
         Dim strRead As String = Path.Combine(strDir, "READ", "FURIKAE.CSV")
         Dim strCounts As String = Nothing
-        File.WriteAllLines(strRead, {Head, Row(1001, "3"), Row(1001, "2"), Row(1002, "2", "9")})
+        File.WriteAllLines(strRead, {Drive.Head, Row(1001, "3"), Row(1001, "2"), Row(1002, "2", "9")})
         Dim d As New Drive
         d.OnMain(Sub(frm)
                      Drive.Press(frm, Keys.F10)
@@ -63,7 +61,7 @@ Public Class ImportTests
         Dim strRead As String = Path.Combine(strDir, "READ", "FURIKAE.CSV")
         Dim strLog As String = Path.Combine(Drive.Bin, "LOG", "LOG_" & Format(Today, "yyyyMMdd") & ".txt")
         File.Delete(strLog)
-        File.WriteAllLines(strRead, {Head, Row(1001)})
+        File.WriteAllLines(strRead, {Drive.Head, Row(1001)})
         Dim d As New Drive
         d.Run("1")
         Assert.False(File.Exists(strRead))
@@ -82,11 +80,11 @@ Public Class ImportTests
         Dim d As New Drive
         d.OnMain(Sub(frm) Drive.Press(frm, Keys.F10)).Answer() _
          .OnMain(Sub(frm)
-                     File.WriteAllLines(strRead, {"移動データ", Head, Row(1001), Row(1002, strDate:="20261130")})
+                     File.WriteAllLines(strRead, {"移動データ", Drive.Head, Row(1001), Row(1002, strDate:="20261130")})
                      Drive.Press(frm, Keys.F10)
                  End Sub).Answer() _
          .OnMain(Sub(frm)
-                     File.WriteAllLines(strRead, {"別データ", Head, Row(1001)})
+                     File.WriteAllLines(strRead, {"別データ", Drive.Head, Row(1001)})
                      Drive.Press(frm, Keys.F10)
                  End Sub).Answer() _
          .OnMain(Sub(frm)
@@ -105,7 +103,7 @@ Public Class ImportTests
         Dim strDir As String = Drive.Prepare("UPDATE SNAME SET VALUE1 = 1, VALUE2 = 1 WHERE Main = 999 AND Sub = 179")
         Dim strCounts As String = Nothing
         Dim lstErr As List(Of String) = Nothing
-        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Head,
+        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Drive.Head,
             "20261215,1,2,11,20261215,1001", Row(1002, "abc"), Row(1003, "0"), Row(1004, strTenpo:="123456"),
             Row(1005, strDate:=""), Row(1006, strTenpo:="9"), Row(1007, strKubn:="13"), Row(1008, strJAN:="4901234567890"),
             Row(1009, strJAN:="4900000000009"), Row(1010, strDate:="20261232"), Row(1011)})
@@ -128,7 +126,7 @@ Public Class ImportTests
         Drive.EditDefinition("原価税抜,0001", "原価税抜,0000")
         Drive.EditDefinition("原価税込,0000,000", "原価税込,0001,009")
         Drive.EditDefinition("売価税抜,0001", "売価税抜,0000")
-        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Head, "20261215,1,2,11,20261215,1001,4901234567894,2,1079.99,5,1"})
+        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Drive.Head, "20261215,1,2,11,20261215,1001,4901234567894,2,1079.99,5,1"})
         Dim d As New Drive
         d.OnMain(Sub(frm)
                      Drive.Press(frm, Keys.F10)
@@ -142,7 +140,7 @@ Public Class ImportTests
     <Fact>
     Public Sub SlipsAreWrittenPerDateStoreKindAndNumberWithinTheLineLimit()
         Dim strDir As String = Drive.Prepare("UPDATE SYSTM SET IDDENGYO = 2")
-        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Head, Row(1001), Row(1001), Row(1001), Row(1002), Row(1001, strTenpo:="2")})
+        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Drive.Head, Row(1001), Row(1001), Row(1001), Row(1002), Row(1001, strTenpo:="2")})
         Dim d As New Drive
         d.OnMain(Sub(frm)
                      Drive.Press(frm, Keys.F10)

@@ -59,4 +59,18 @@ Public Class StartTests
                  End Sub).Run()
         Assert.True(blnReset)
     End Sub
+    <Fact>
+    Public Sub StartWithStaffUnknownToTheDatabaseOpensTheLookup()
+        Dim strSettings As String = Path.Combine(Drive.Bin, "INI", "Settings.xml")
+        Dim strHeader As String = Nothing
+        Drive.Prepare()
+        File.WriteAllText(strSettings, File.ReadAllText(strSettings).Replace("<Xml担当者>00001<", "<Xml担当者>00099<"))
+        Dim d As New Drive
+        d.OnForm(Sub(frm As frmMASTER_GET.mfrmMASTER_GET) Drive.Press(frm, Keys.Enter)) _
+         .OnMain(Sub(frm)
+                     strHeader = frm.CntHP.mcntHP_NAME(8) & " " & frm.CntHP.mcntHP_NAME(9)
+                     Drive.Press(frm, Keys.F1)
+                 End Sub).Run()
+        Assert.Equal("1 山田 太郎", strHeader)
+    End Sub
 End Class
