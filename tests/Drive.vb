@@ -49,7 +49,7 @@ Public Class Drive
     Public Function Answer(Optional ByVal result As DialogResult = DialogResult.OK) As Drive
         Return Step_("message box", Function() Top() IsNot Nothing AndAlso Top().GetType().Name = "MessageBoxForm",
                      Sub()
-                         Messages.Add(CStr(Top().GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Top())))
+                         Messages.Add(CStr(Field(Top(), "msgbox_text")))
                          Top().DialogResult = result
                      End Sub)
     End Function
