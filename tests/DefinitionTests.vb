@@ -28,10 +28,12 @@ Public Class DefinitionTests
         Dim strDir As String = Drive.Prepare()
         Dim decKosu As Decimal
         File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {"見出し", "20261215,1,2,11,20261215,1001,4901234567894,3,1000,2000,1"})
+        ' Row 35 (振替種別) left empty is told as column 0 and ignored.
         OpenForEdit().OnForm(Sub(frm As FrmH0492MH_変更)
                                  gtxtC(16).Text = "3"
+                                 gtxtC(35).Text = ""
                                  Drive.Press(frm, Keys.F12)
-                             End Sub, Shown) _
+                             End Sub, Shown).Answer() _
             .OnMain(Sub(frm)
                         Drive.Press(frm, Keys.F10)
                         decKosu = gudtIDOTZ(1).mdecKOSU
@@ -51,6 +53,8 @@ Public Class DefinitionTests
          .OnForm(Sub(frm As FrmH0492MH_変更)
                      gtxtC(16).Text = "12"
                      gChkT(26).Checked = True
+                     ' Fourteen full-width characters: the 27-byte name keeps thirteen.
+                     frm.txtName.Text = "振替ＣＳＶ取込定義ファイル一"
                      Drive.Press(frm, Keys.F9)
                  End Sub).AnswerFile(Path.Combine(strIni, "test.xml")).Answer(DialogResult.Yes).Answer() _
          .OnForm(Sub(frm As FrmH0492MH_変更)
@@ -58,13 +62,13 @@ Public Class DefinitionTests
                      Drive.Press(frm, Keys.F8)
                  End Sub).AnswerFile(Path.Combine(strIni, "H0492MT_test.xml")) _
          .OnForm(Sub(frm As FrmH0492MH_変更)
-                     strRead = gtxtC(16).Text & gChkT(16).Checked & gChkT(26).Checked & gtxtC(17).Text
+                     strRead = gtxtC(16).Text & gChkT(16).Checked & gChkT(26).Checked & gtxtC(17).Text & frm.txtName.Text
                      Drive.Press(frm, Keys.F1)
                  End Sub) _
          .OnMain(Sub(frm) Drive.Press(frm, Keys.F1)).Run()
         Assert.Contains("振替ＣＳＶ取込定義ファイル以外 : H0492MT_abc.txt が選択されました。", d.Messages)
         Assert.Contains("振替ＣＳＶ取込定義ファイル" & vbCrLf & vbCrLf & Path.Combine(strIni, "H0492MT_test.xml") & " を登録しました。　", d.Messages)
-        Assert.Equal("12TrueTrue9", strRead)
+        Assert.Equal("12TrueTrue9振替ＣＳＶ取込定義ファイル", strRead)
     End Sub
     <Fact>
     Public Sub InitialiseKeepsDateStoreAndKindAndArrowsAndEnterMoveBetweenColumns()

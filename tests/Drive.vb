@@ -10,6 +10,7 @@ Public Class Drive
     Private ReadOnly mlstSteps As New List(Of Tuple(Of String, Func(Of Boolean), Action))
     Private mintNext As Integer
     Private mexError As Exception
+    Private mtmrEnd As Timer
     ''' <summary>Texts of the message boxes answered, in order.</summary>
     Public ReadOnly Messages As New List(Of String)
 
@@ -178,6 +179,7 @@ Public Class Drive
             ModH0492MH_Main.Main()
         Finally
             RemoveHandler Application.ThreadException, handler
+            If mtmrEnd IsNot Nothing Then mtmrEnd.Dispose()
         End Try
         If mexError IsNot Nothing Then Throw New Exception("the run failed: " & mexError.Message, mexError)
         Assert.True(mintNext = mlstSteps.Count, "steps left from " & mintNext)
@@ -188,10 +190,30 @@ Public Class Drive
         For Each frm As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
             frm.Close()
         Next
+        EndWhenClosed()
+    End Sub
+
+    ''' <summary>Ends the message loops once no window shows: the main window closed inside a modal
+    ''' loop leaves its own loop running.</summary>
+    Private Sub EndWhenClosed()
+        If mtmrEnd IsNot Nothing Then Exit Sub
+        mtmrEnd = New Timer With {.Interval = 50}
+        AddHandler mtmrEnd.Tick, Sub()
+                                     If Top() IsNot Nothing Then Exit Sub
+                                     ' Mono posts the loop's end to its main window, gone by now.
+                                     Dim typ As Type = GetType(Application).GetNestedType("MWFThread", BindingFlags.NonPublic)
+                                     Dim objThread As Object = typ.GetProperty("Current").GetValue(Nothing)
+                                     CType(typ.GetProperty("Context").GetValue(objThread), ApplicationContext).MainForm = Nothing
+                                     Application.ExitThread()
+                                 End Sub
+        mtmrEnd.Start()
     End Sub
 
     Private Sub Schedule()
-        If mintNext >= mlstSteps.Count Then Exit Sub
+        If mintNext >= mlstSteps.Count Then
+            If mintNext > 0 Then EndWhenClosed()
+            Exit Sub
+        End If
         Dim objStep = mlstSteps(mintNext)
         Dim dtmLimit As Date = Now.AddSeconds(20)
         Dim tmr As New Timer With {.Interval = 50}

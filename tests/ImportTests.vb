@@ -32,7 +32,8 @@ Public Class ImportTests
         Dim strDir As String = Drive.Prepare()
         Dim strRead As String = Path.Combine(strDir, "READ", "FURIKAE.CSV")
         Dim strCounts As String = Nothing
-        File.WriteAllLines(strRead, {Drive.Head, Row(1001, "3"), Row(1001, "2"), Row(1002, "2", "9")})
+        ' The last row is too short for the slip date, so the lock-period check leaves it to the row checks.
+        File.WriteAllLines(strRead, {Drive.Head, Row(1001, "3"), Row(1001, "2"), Row(1002, "2", "9"), "20261215,1,2,11"})
         Dim d As New Drive
         d.OnMain(Sub(frm)
                      Drive.Press(frm, Keys.F10)
@@ -43,7 +44,7 @@ Public Class ImportTests
                      strCounts &= "/" & frm.lblTouroku_Co.Text
                      Drive.Press(frm, Keys.F1)
                  End Sub).Run()
-        Assert.Equal("3/2/0/1/2", strCounts)
+        Assert.Equal("4/2/0/2/2", strCounts)
         Assert.Equal({"実行処理を終了しました。"}, d.Messages)
         Assert.False(File.Exists(strRead))
         Assert.Equal({"1,1001,3,1000,1100,6000,6600,0", "1,1001,2,1000,1100,4000,4400,0"},
@@ -52,7 +53,23 @@ Public Class ImportTests
         Assert.Equal(2, strOK.Length)
         Assert.StartsWith("正常,2," & Format(Today, "yyyyMMdd") & ",", strOK(1))
         Assert.EndsWith("," & Row(1001, "2"), strOK(1))
-        Assert.Equal({"未処理エラー,3,移動元店舗(9)," & Row(1002, "2", "9")}, File.ReadAllLines(Path.Combine(strDir, "NG", "NG_振替File.csv")))
+        Assert.Equal({"未処理エラー,3,移動元店舗(9)," & Row(1002, "2", "9"), "未処理エラー,4,全体長(4),20261215,1,2,11"},
+                     File.ReadAllLines(Path.Combine(strDir, "NG", "NG_振替File.csv")))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedSlipWriteEndsTheRunInErrorAndKeepsTheInputFile()
+        Dim strDir As String = Drive.Prepare("CREATE TRIGGER REFUSE BEFORE INSERT ON IDOTZ WHEN NEW.DENP = 1002 BEGIN SELECT RAISE(ABORT, 'refused'); END")
+        Dim strRead As String = Path.Combine(strDir, "READ", "FURIKAE.CSV")
+        File.WriteAllLines(strRead, {Drive.Head, Row(1001), Row(1002), Row(1003)})
+        Dim d As New Drive
+        d.OnMain(Sub(frm)
+                     Drive.Press(frm, Keys.F10)
+                     Drive.Press(frm, Keys.F12)
+                 End Sub).Answer().OnMain(Sub(frm) Drive.Press(frm, Keys.F1)).Run()
+        Assert.Equal({"実行中にエラーが発生しました。"}, d.Messages)
+        Assert.True(File.Exists(strRead))
+        Assert.Equal({"1001"}, Drive.Query("SELECT DENP FROM IDOTZ"))
     End Sub
 
     <Fact>
@@ -123,18 +140,44 @@ Public Class ImportTests
     Public Sub PricesComeFromTheProductAndTaxMastersRoundedByTheSystemMaster()
         Dim strDir As String = Drive.Prepare("UPDATE SYSTM SET HASU = 1", "UPDATE TAXMF SET ZDATE = 20270101")
         Dim objRow As udtIDOTZ = Nothing
+        Dim objNoTax As udtIDOTZ = Nothing
         Drive.EditDefinition("原価税抜,0001", "原価税抜,0000")
         Drive.EditDefinition("原価税込,0000,000", "原価税込,0001,009")
         Drive.EditDefinition("売価税抜,0001", "売価税抜,0000")
-        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Drive.Head, "20261215,1,2,11,20261215,1001,4901234567894,2,1079.99,5,1"})
+        Drive.EditDefinition("メーカー,0000,000", "メーカー,0001,012")
+        Drive.EditDefinition("税区分,0000,000", "税区分,0001,013")
+        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Drive.Head, "20261215,1,2,11,20261215,1001,4901234567894,2,1079.99,5,1,200,1",
+                                                                         "20261215,1,2,11,20261215,1001,4901234567894,2,1079.99,5,1,200,2"})
+        Dim d As New Drive
+        d.OnMain(Sub(frm)
+                     Drive.Press(frm, Keys.F10)
+                     objRow = gudtIDOTZ(1)
+                     objNoTax = gudtIDOTZ(2)
+                     Drive.Press(frm, Keys.F1)
+                 End Sub).Run()
+        Assert.Equal({999.99D, 1079.99D, 1999.98D, 2159.98D}, {objRow.mdecDKIN, objRow.mdecDKINS, objRow.mdecDKEI, objRow.mdecDKEIS})
+        Assert.Equal({2000D, 2200D, 4000D, 4400D}, {objRow.mdecUKIN, objRow.mdecUKINS, objRow.mdecUKEI, objRow.mdecUKEIS})
+        ' The maker read from the file stays; the supplier comes from the product.
+        Assert.Equal({200, 100}, {objRow.mintMaker, objRow.mintSIIRE})
+        ' Tax division 2 takes no tax.
+        Assert.Equal({1079.99D, 1079.99D}, {objNoTax.mdecDKIN, objNoTax.mdecDKINS})
+    End Sub
+
+    <Fact>
+    Public Sub ACountOfZeroBesideATotalFromTheFileKeepsTheMasterPrice()
+        Dim strDir As String = Drive.Prepare()
+        Dim objRow As udtIDOTZ = Nothing
+        Drive.EditDefinition("数量,0001,008,00000,001,0001", "数量,0001,008,00000,001,0000")
+        Drive.EditDefinition("原価税抜,0001,009", "原価税抜,0000,000")
+        Drive.EditDefinition("原価合計税抜,0000,000,00001", "原価合計税抜,0001,012,00000")
+        File.WriteAllLines(Path.Combine(strDir, "READ", "FURIKAE.CSV"), {Drive.Head, Row(1001, "0") & ",500"})
         Dim d As New Drive
         d.OnMain(Sub(frm)
                      Drive.Press(frm, Keys.F10)
                      objRow = gudtIDOTZ(1)
                      Drive.Press(frm, Keys.F1)
                  End Sub).Run()
-        Assert.Equal({999.99D, 1079.99D, 1999.98D, 2159.98D}, {objRow.mdecDKIN, objRow.mdecDKINS, objRow.mdecDKEI, objRow.mdecDKEIS})
-        Assert.Equal({2000D, 2200D, 4000D, 4400D}, {objRow.mdecUKIN, objRow.mdecUKINS, objRow.mdecUKEI, objRow.mdecUKEIS})
+        Assert.Equal({0D, 1000D, 500D}, {objRow.mintERR, objRow.mdecDKIN, objRow.mdecDKEI})
     End Sub
 
     <Fact>

@@ -67,12 +67,11 @@ Partial Public Class CsvImportForm
 
         Try
             strRec = Split(strData, ",")
-            ' Both columns are read before the length checks below, so a row too short for item 2
-            ' or item 7, or an item with column 0, throws here and the Catch makes the row fail.
-            intDate = CInt(Val(strRec(gudt項目Data(2).intColam - 1)))
-            intDate = CInt(Val(strRec(gudt項目Data(7).intColam - 1)))
 
+            ' Each column is read only after its guard, so a row too short for item 2 or item 7,
+            ' or an item with column 0, skips that item's check.
             If gudt項目Data(2).intColam <> 0 And strRec.Length >= gudt項目Data(2).intColam Then                     'NULL設定日付 2014/04/20
+                intDate = CInt(Val(strRec(gudt項目Data(2).intColam - 1)))
                 ' This check applies only while the enable flag is False and a lock date above
                 ' zero is set. Item 7 below follows the same rule with its own flag.
                 If gblnEnableLockDate_SDate = False And 0 < gintLockDate Then    '2014/02/04
@@ -88,6 +87,7 @@ Partial Public Class CsvImportForm
             End If
 
             If gudt項目Data(7).intColam <> 0 And strRec.Length >= gudt項目Data(7).intColam Then                     'NULL設定日付 2014/04/20
+                intDate = CInt(Val(strRec(gudt項目Data(7).intColam - 1)))
                 If gblnEnableLockDate_DDate = False And 0 < gintLockDate Then    '2014/02/04
 
                     If CInt(Val(strRec(gudt項目Data(7).intColam - 1))) <= gintLockDate Or _
@@ -298,7 +298,7 @@ Partial Public Class CsvImportForm
         intNull = gudt項目Data(intXml).intNull
 
         ' VB treats an empty string as equal to Nothing, so an empty field takes this branch. If
-        ' the item is optional, it becomes " " or "0". If it is required, it is marked "(Nu)".
+        ' the item is optional, it is stored as " " or "0". If it is required, it is marked "(Nu)".
         If strData = Nothing Then
             If intNull = 0 Then
                 If intNumeric = 0 Then
@@ -306,6 +306,7 @@ Partial Public Class CsvImportForm
                 Else
                     strData = "0"
                 End If
+                FncFncCSV_Data_Set(intLine, intXml, strData)
             Else
                 FncFncCSV_Data_Set(intLine, 90, "1")  '必須エラー
                 FncFncCSV_Data_Set(intLine, 91, strName & "(Nu)")    '必須エラー
@@ -403,7 +404,7 @@ Partial Public Class CsvImportForm
             ' For a numeric item, the limit is a digit count. With a limit of 5, the maximum is
             ' 99999, and 100000 fails. Only the upper bound is tested, so negative values pass.
             longMAX = (Math.Pow(10, intByte) - 1)
-            If CLng(strData) > longMAX Then
+            If CDec(strData) > longMAX Then
                 FncByte_check = False
             End If
         End If

@@ -484,10 +484,10 @@ Partial Public Class CsvImportForm
 		
 		With gudtIDOTZ(intline)
 			If intDKinCheck = 0 Then
-				If intDkeiCheck = 1 Then
-					' Dividing by .mdecKOSU throws DivideByZeroException when the count is 0. For
-					' example, a total of 1000 with a count of 4 gives 250. The flag is then set
-					' so the later step treats this derived price as entered.
+				If intDkeiCheck = 1 And .mdecKOSU <> 0 Then
+					' A total of 1000 with a count of 4 gives 250; a count of 0 keeps the master
+					' price. The flag is then set so the later step treats this derived price as
+					' entered.
 					.mdecDKIN = .mdecDKEI / .mdecKOSU
 					intDKinCheck = 1
 				Else
@@ -498,7 +498,7 @@ Partial Public Class CsvImportForm
 			End If
 			
 			If intDKinSCheck = 0 Then
-				If intdkeiSCheck = 1 Then
+				If intdkeiSCheck = 1 And .mdecKOSU <> 0 Then
 					.mdecDKINS = .mdecDKEIS / .mdecKOSU
 					intDKinSCheck = 1
 				Else
@@ -545,7 +545,7 @@ Partial Public Class CsvImportForm
 			End If
 			
 			If intUkinCheck = 0 Then
-				If intUkeiCheck = 1 Then
+				If intUkeiCheck = 1 And .mdecKOSU <> 0 Then
 					.mdecUKIN = .mdecUKEI / .mdecKOSU
 					intUkinCheck = 1
 				Else
@@ -554,7 +554,7 @@ Partial Public Class CsvImportForm
 			End If
 			
 			If intUkinSCheck = 0 Then
-				If intUkeiSCheck = 1 Then
+				If intUkeiSCheck = 1 And .mdecKOSU <> 0 Then
 					.mdecUKINS = .mdecUKEIS / .mdecKOSU
 					intUkinSCheck = 1
 				Else

@@ -215,7 +215,8 @@ Partial Public Class CsvImportForm
     Private Sub subSyohn_Data_Set(ByVal intline As Integer)
         With gudtIDOTZ(intline)
             ' Only fields whose item flag is 0 are filled from the product master; any other flag
-            ' keeps the CSV value. A nonzero gintKoteiSiire keeps the supplier as read.
+            ' keeps the CSV value. A nonzero gintKoteiSiire keeps the supplier as read unless item 13's
+            ' flag is 0.
             If gintKoteiSiire = 0 Then
                 If gudt項目Data(6).intFlag = 0 Then
                     .mintSIIRE = gobjSyohn.mudtSYOHN(0).mintSIIRE
@@ -225,7 +226,7 @@ Partial Public Class CsvImportForm
                 .mlngTANTO = gobjSyohn.mudtSYOHN(0).mlngTANTO
             End If
             If gudt項目Data(13).intFlag = 0 Then
-                .mintMaker = gobjSyohn.mudtSYOHN(0).mintSIIRE
+                .mintSIIRE = gobjSyohn.mudtSYOHN(0).mintSIIRE
             End If
             If gudt項目Data(14).intFlag = 0 Then
                 .mintMaker = gobjSyohn.mudtSYOHN(0).mintMAKER
@@ -299,9 +300,9 @@ Partial Public Class CsvImportForm
 
         ' True treats decSou as tax-inclusive. The rounding mode comes from mintHasu.
         If blnTAX = True Then '内税
-            FncTAX_Comp = FncTaxSyori(intDATE, intTaxNo, 1, mintHasu, True, decSou)
+            FncTAX_Comp = FncTaxSyori(intDATE, intTaxNo, intTAXKUBN, mintHasu, True, decSou)
         Else
-            FncTAX_Comp = FncTaxSyori(intDATE, intTaxNo, 1, mintHasu, False, decSou)
+            FncTAX_Comp = FncTaxSyori(intDATE, intTaxNo, intTAXKUBN, mintHasu, False, decSou)
         End If
     End Function
 
@@ -583,8 +584,8 @@ Partial Public Class CsvImportForm
         Next
 
         ' This writes the last group, which never meets a slip change or the size limit inside the
-        ' loop.
-        If gintWriteLine > 0 Then
+        ' loop, unless a write in the loop failed.
+        If gintWriteLine > 0 And Fnc実行処理_Main = True Then
             Fnc実行処理_Main = FncIDOTZWrite()
             Call SubData_New()
 

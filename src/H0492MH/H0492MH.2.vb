@@ -31,13 +31,13 @@ Partial Public Class FrmH0492MH_変更
             ' Only ticked rows take part, and each is compared only with later rows, so every
             ' duplicate pair is reported once.
             If gChkT(intFun).Checked = True Then
-                If CInt(gtxtC(intFun).Text) = 0 Then
+                If Val(gtxtC(intFun).Text) = 0 Then
                     MsgBox(glblM(intFun).Text & " 列 ０ は、無視されます。")
                 Else
                     For intI_1 = intFun + 1 To C_intMaxoffice
                         If intFun <> intI_1 Then
                             If gChkT(intI_1).Checked = True Then
-                                If CInt(gtxtC(intFun).Text) = CInt(gtxtC(intI_1).Text) Then
+                                If Val(gtxtC(intFun).Text) = Val(gtxtC(intI_1).Text) Then
                                     Dim MU As MsgBoxResult = MsgBox(glblM(intFun).Text & " と " & glblM(intI_1).Text & "が、同一列を参照しています。", MsgBoxStyle.OkCancel)
                                     If MU = MsgBoxResult.Cancel Then
                                         Fnc設定_Check = False
@@ -158,9 +158,8 @@ Partial Public Class FrmH0492MH_変更
             ' source slot even though the shown rows skip unnamed entries.
             With gudt項目Data(gtxtC(intI).Tag)
                 .intFlag = gChkT(intI).Checked * -1
-                ' The text is converted implicitly, so the column box must hold a number when this
-                ' runs.
-                .intColam = gtxtC(intI).Text
+                ' An empty or non-numeric column box gives column 0.
+                .intColam = Val(gtxtC(intI).Text)
                 .intCheck = gchkM(intI).Checked * -1
                 ' Only ticked fields count toward gintMaxColumn. With ticked columns 3, 7 and 5 it
                 ' ends at 7.
@@ -454,8 +453,9 @@ Partial Public Class FrmH0492MH_変更
     End Sub
 
     ''' <summary>
-    ''' Returns the first intI Shift_JIS bytes of strdata as a string. strdata must encode to at
-    ''' least intI bytes; the callers ensure this by padding with spaces.
+    ''' Returns the first intI Shift_JIS bytes of strdata as a string, a character cut in two giving
+    ''' way to a space. strdata must encode to at least intI bytes; the callers ensure this by
+    ''' padding with spaces.
     ''' </summary>
     Private Function Fnc文字列(ByVal strdata As String, ByVal intI As Integer) As String
 
@@ -470,6 +470,9 @@ Partial Public Class FrmH0492MH_変更
 
         bytByteData = Shift_JIS.GetBytes(strdata)
         Fnc文字列 = Shift_JIS.GetString(bytByteData, 0, intI)
+        If Not Shift_JIS.GetString(bytByteData).StartsWith(Fnc文字列, StringComparison.Ordinal) Then
+            Fnc文字列 = Shift_JIS.GetString(bytByteData, 0, intI - 1) & " "
+        End If
 
     End Function
 
@@ -501,7 +504,7 @@ Partial Public Class FrmH0492MH_変更
         strprint = gudt項目Data(gtxtC(intI).Tag).strDummy & ","
         strprint = strprint & gudt項目Data(gtxtC(intI).Tag).strName & ","
         strprint = strprint & Format(gChkT(intI).Checked * -1, "0000") & ","
-        strprint = strprint & Format(CInt(gtxtC(intI).Text), "000") & ","
+        strprint = strprint & Format(Val(gtxtC(intI).Text), "000") & ","
         strprint = strprint & Format(gchkM(intI).Checked * -1, "0000") & ","
         strprint = strprint & Format(gudt項目Data(gtxtC(intI).Tag).intNumeric, "0000") & ","
         strprint = strprint & Format(gudt項目Data(gtxtC(intI).Tag).intZero, "0000") & ","
@@ -662,6 +665,7 @@ Partial Public Class FrmH0492MH_変更
 
                 objReader.Close()
                 Me.Close()
+                Fnc定義_File_Read = False
 
             End Try
         Else

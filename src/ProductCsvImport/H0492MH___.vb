@@ -166,7 +166,7 @@ Partial Public Class FrmH0492MH_変更
         ElseIf e.KeyCode = Keys.Up Then
             ' Tag must hold a number from 0 to 80, because it indexes gtxtC. Up from Tag 2 or
             ' lower wraps to 74.
-            If CInt(Me.ActiveControl.Tag) >= 2 Then
+            If CInt(Me.ActiveControl.Tag) > 2 Then
                 gtxtC(CInt(Me.ActiveControl.Tag) - 1).Focus()
             Else
                 gtxtC(74).Focus()
