@@ -59,18 +59,18 @@ Partial Public Class FrmH0492MH_変更
     Private Sub sub処理開始()
         ' In read-only mode only key 1 stays on; keys 3, 5, 8, 9 and 12 are switched off.
         If gblnRead_only Then
-            Fkey(1) = True
-            Fkey(3) = False
-            Fkey(5) = False
-            Fkey(8) = False
-            Fkey(9) = False
+            Fkey(C_F戻る) = True
+            Fkey(C_F中止) = False
+            Fkey(C_F初期化) = False
+            Fkey(C_F読込) = False
+            Fkey(C_F書出) = False
             Fkey(C_F確定) = False
         Else
-            Fkey(1) = True '< F12=True;ON,False;OFF
-            Fkey(3) = True
-            Fkey(5) = True
-            Fkey(8) = True
-            Fkey(9) = True
+            Fkey(C_F戻る) = True '< F12=True;ON,False;OFF
+            Fkey(C_F中止) = True
+            Fkey(C_F初期化) = True
+            Fkey(C_F読込) = True
+            Fkey(C_F書出) = True
             Fkey(C_F確定) = True
         End If
         Call subFkey_Function() 'Fkeyの表示
