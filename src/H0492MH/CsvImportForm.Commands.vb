@@ -687,11 +687,11 @@ Partial Public Class CsvImportForm
                 ' example, 20240331 becomes "2024/03/31".
                 strDate = strDATE_Start.Substring(0, 4) & "/" & strDATE_Start.Substring(4, 2) & "/" & strDATE_Start.Substring(6, 2)
 
-                Dim dblDate As Date = CType(strDate, Date)
+                Dim dtmDate As Date = CType(strDate, Date)
 
                 ' The day after the lock date is the first allowed day, so 2024/03/31 becomes
                 ' 2024/04/01. The Date is turned into a string in the current culture's format.
-                strDate = dblDate.AddDays(1)
+                strDate = dtmDate.AddDays(1)
 
                 ' The "/" here is a literal in the numeric pattern, so 20240430 becomes
                 ' "2024/04/30".

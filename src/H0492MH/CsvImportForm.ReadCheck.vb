@@ -6,7 +6,7 @@ Partial Public Class CsvImportForm
     Inherits System.Windows.Forms.Form
 
     Private Function Fnc入力禁止日チェック処理() As Boolean
-        Dim strstrDataWrk As String '------Sting型のData--
+        Dim strDataWrk As String '------Sting型のData--
         Dim ReadData As System.IO.StreamReader
         Dim lngLine As Integer
         Dim BlnRet As Boolean
@@ -20,7 +20,7 @@ Partial Public Class CsvImportForm
         '   シーケンシャルファイル読込
         '-----------------------------------------------------------------------------
         Do While ReadData.Peek <> -1
-            strstrDataWrk = ReadData.ReadLine()
+            strDataWrk = ReadData.ReadLine()
             '-----------------------------------------------------------------------------
             '   弥生取込
             '-----------------------------------------------------------------------------
@@ -28,20 +28,20 @@ Partial Public Class CsvImportForm
 
             If lngLine = 1 Then
                 If gint1LineFlag + gint2LineFlag = 0 Then   'Uwork
-                    BlnRet = FncDate_check(strstrDataWrk)
+                    BlnRet = FncDate_check(strDataWrk)
                     If BlnRet = False Then
                         Fnc入力禁止日チェック処理 = False
                     End If
                 End If
             ElseIf lngLine = 2 Then '0166 20121119
                 If gint1LineFlag + gint2LineFlag <= 1 Then  'UPPO仮
-                    BlnRet = FncDate_check(strstrDataWrk)
+                    BlnRet = FncDate_check(strDataWrk)
                     If BlnRet = False Then
                         Fnc入力禁止日チェック処理 = False
                     End If
                 End If
             ElseIf lngLine > 2 Then
-                BlnRet = FncDate_check(strstrDataWrk)
+                BlnRet = FncDate_check(strDataWrk)
 
                 If BlnRet = False Then
                     Fnc入力禁止日チェック処理 = False
@@ -283,7 +283,7 @@ Partial Public Class CsvImportForm
     ''' checks pass.
     ''' </summary>
     Private Function FncCSV_Data_Check_Main(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
-        Dim intByeee As Integer
+        Dim intByte As Integer
         Dim intNumeric As Integer
         Dim intZero As Integer
         Dim intNull As Integer
@@ -294,7 +294,7 @@ Partial Public Class CsvImportForm
         strName = Trim(gudt項目Data(intXml).strName)
         intNumeric = gudt項目Data(intXml).intNumeric
         intZero = gudt項目Data(intXml).intZero
-        intByeee = gudt項目Data(intXml).intByte
+        intByte = gudt項目Data(intXml).intByte
         intNull = gudt項目Data(intXml).intNull
 
         ' VB treats an empty string as equal to Nothing, so an empty field takes this branch. If
@@ -325,7 +325,7 @@ Partial Public Class CsvImportForm
                 'オール０チェック
                 If FncZero_check(strData, intZero, intNumeric) = True Then
                     'バイトチェック
-                    If FncByte_check(strData, intByeee, intNumeric) = True Then
+                    If FncByte_check(strData, intByte, intNumeric) = True Then
                         FncFncCSV_Data_Set(intLine, intXml, strData)
                     Else
                         FncFncCSV_Data_Set(intLine, 90, "1")  '必須エラー

@@ -39,16 +39,14 @@ Public Class FrmH0492MH_設定
         '=== ファンクションキーを表示
         '--------------------------------------------------------------------------------
         CntFP.mcntFPintF_FUNC(0) = True
-        ' Slots 1 and 3 are the same numbers as F終了 and F中止, so the key handler's checks line up
-        ' with these buttons.
-        CntFP.mcntFPintF_FUNC(1) = True : CntFP.mcntFPstrL_NAME(1) = "F1" : CntFP.mcntFPstrB_NAME(1) = "終了" : CntFP.mcntFPcolBColor(1) = Color.LightCoral : CntFP.mcntFPcolFColor(1) = Color.Black
-        CntFP.mcntFPintF_FUNC(3) = True : CntFP.mcntFPstrL_NAME(3) = "F3" : CntFP.mcntFPstrB_NAME(3) = "中止" : CntFP.mcntFPcolBColor(3) = Color.LightPink : CntFP.mcntFPcolFColor(3) = Color.Red
+        CntFP.mcntFPintF_FUNC(F終了) = True : CntFP.mcntFPstrL_NAME(F終了) = "F1" : CntFP.mcntFPstrB_NAME(F終了) = "終了" : CntFP.mcntFPcolBColor(F終了) = Color.LightCoral : CntFP.mcntFPcolFColor(F終了) = Color.Black
+        CntFP.mcntFPintF_FUNC(F中止) = True : CntFP.mcntFPstrL_NAME(F中止) = "F3" : CntFP.mcntFPstrB_NAME(F中止) = "中止" : CntFP.mcntFPcolBColor(F中止) = Color.LightPink : CntFP.mcntFPcolFColor(F中止) = Color.Red
         CntFP.mcntFPintF_FUNC(F実行) = True : CntFP.mcntFPstrL_NAME(F実行) = "F12" : CntFP.mcntFPstrB_NAME(F実行) = "実行" : CntFP.mcntFPcolBColor(F実行) = Color.WhiteSmoke : CntFP.mcntFPcolFColor(F実行) = Color.DarkGreen
         For intI = 1 To 24
             Fkey(intI) = CntFP.mcntFPintF_FUNC(intI)
         Next
 
-        Call CntFP.cntsubFP_Disp(F終了)
+        Call CntFP.cntsubFP_Disp(1)
 
         ' Runs last, so the header and function keys are already drawn behind the password dialog.
         Call sub処理開始()
