@@ -46,7 +46,7 @@ Partial Public Class CsvImportForm
 
     Private Function FncTenpo_Check(ByVal intCD As Integer) As Boolean
         Dim KEYS(0) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncTenpo_Check = True
 
         ' Zero means no code was given, and it passes. The same rule holds in the other code
@@ -54,71 +54,71 @@ Partial Public Class CsvImportForm
         If intCD = 0 Then Exit Function
 
         KEYS(0) = intCD
-        intRtn = gdtbTenpo.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbTenpo.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncTenpo_Check = False
         End If
     End Function
 
     Private Function FncBumon_Check(ByVal intCD As Integer) As Boolean
         Dim KEYS(0) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncBumon_Check = True
 
         If intCD = 0 Then Exit Function
 
         KEYS(0) = intCD
-        intRtn = gdtbBumon.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbBumon.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncBumon_Check = False
         End If
     End Function
 
     Private Function FncMaker_Check(ByVal intCD As Integer) As Boolean
         Dim KEYS(0) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncMaker_Check = True
 
         If intCD = 0 Then Exit Function
 
         KEYS(0) = intCD
-        intRtn = gdtbMaker.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbMaker.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncMaker_Check = False
         End If
     End Function
 
     Private Function FncClass_Check(ByVal intCD As Integer) As Boolean
         Dim KEYS(0) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncClass_Check = True
 
         If intCD = 0 Then Exit Function
 
         KEYS(0) = intCD
-        intRtn = gdtbClass.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbClass.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncClass_Check = False
         End If
     End Function
 
     Private Function FncSiire_Check(ByVal intCD As Integer) As Boolean
         Dim KEYS(0) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncSiire_Check = True
 
         If intCD = 0 Then Exit Function
 
         KEYS(0) = intCD
-        intRtn = gdtbSiire.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbSiire.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncSiire_Check = False
         End If
     End Function
 
     Private Function FncHinban_Check(ByVal intMaker As Integer, ByVal strHinban As String) As Boolean
         Dim KEYS(1) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncHinban_Check = True
 
         ' A blank part number passes. Otherwise the trimmed value is looked up together with the
@@ -127,29 +127,29 @@ Partial Public Class CsvImportForm
 
         KEYS(0) = intMaker
         KEYS(1) = Trim(strHinban)
-        intRtn = gdtbHinban.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbHinban.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncHinban_Check = False
         End If
     End Function
 
     Private Function FncTanto_Check(ByVal lngCD As Long) As Boolean
         Dim KEYS(0) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncTanto_Check = True
 
         If lngCD = 0 Then Exit Function
 
         KEYS(0) = lngCD
-        intRtn = gdtbTanto.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbTanto.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncTanto_Check = False
         End If
     End Function
 
     Private Function FncSName_Check(ByVal intMain As Integer, ByVal intSub As Integer) As Boolean
         Dim KEYS(1) As Object
-        Dim intRtn As System.Data.DataRow
+        Dim drwRtn As System.Data.DataRow
         FncSName_Check = True
 
         ' Only a zero sub code is exempt. A zero main code with a nonzero sub code is still looked
@@ -158,8 +158,8 @@ Partial Public Class CsvImportForm
 
         KEYS(0) = intMain
         KEYS(1) = intSub
-        intRtn = gdtbSname.Rows.Find(KEYS)
-        If intRtn Is Nothing Then
+        drwRtn = gdtbSname.Rows.Find(KEYS)
+        If drwRtn Is Nothing Then
             FncSName_Check = False
         End If
     End Function

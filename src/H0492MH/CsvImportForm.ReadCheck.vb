@@ -230,8 +230,8 @@ Partial Public Class CsvImportForm
         ' Fields are split on every comma. Quotes are removed only per value below, so a comma
         ' inside quotes adds a field. A short row skips all item checks.
         If strRec.Length < gintMaxColumn Then 'KOTAI TUIKA
-            FncFncCSV_Data_Set(intLine, 92, "9")
-            FncFncCSV_Data_Set(intLine, 91, "全体長(" & strRec.Length & ")")
+            FncCSV_Data_Set(intLine, 92, "9")
+            FncCSV_Data_Set(intLine, 91, "全体長(" & strRec.Length & ")")
             FncCSV_Data_処理 = False
         Else
             gudtIDOTZ(intLine).mintSIIRE = gintKoteiSiire
@@ -306,10 +306,10 @@ Partial Public Class CsvImportForm
                 Else
                     strData = "0"
                 End If
-                FncFncCSV_Data_Set(intLine, intXml, strData)
+                FncCSV_Data_Set(intLine, intXml, strData)
             Else
-                FncFncCSV_Data_Set(intLine, 90, "1")  '必須エラー
-                FncFncCSV_Data_Set(intLine, 91, strName & "(Nu)")    '必須エラー
+                FncCSV_Data_Set(intLine, 90, "1")  '必須エラー
+                FncCSV_Data_Set(intLine, 91, strName & "(Nu)")    '必須エラー
 
             End If
         Else
@@ -326,19 +326,19 @@ Partial Public Class CsvImportForm
                 If FncZero_check(strData, intZero, intNumeric) = True Then
                     'バイトチェック
                     If FncByte_check(strData, intByte, intNumeric) = True Then
-                        FncFncCSV_Data_Set(intLine, intXml, strData)
+                        FncCSV_Data_Set(intLine, intXml, strData)
                     Else
-                        FncFncCSV_Data_Set(intLine, 90, "1")  '必須エラー
-                        FncFncCSV_Data_Set(intLine, 91, strName & "(B)")    '必須エラー
+                        FncCSV_Data_Set(intLine, 90, "1")  '必須エラー
+                        FncCSV_Data_Set(intLine, 91, strName & "(B)")    '必須エラー
                     End If     'バイトチェック
 
                 Else
-                    FncFncCSV_Data_Set(intLine, 90, "1")  '必須エラー
-                    FncFncCSV_Data_Set(intLine, 91, strName & "(Z)")    '必須エラー
+                    FncCSV_Data_Set(intLine, 90, "1")  '必須エラー
+                    FncCSV_Data_Set(intLine, 91, strName & "(Z)")    '必須エラー
                 End If  'zero
             Else
-                FncFncCSV_Data_Set(intLine, 90, "1")  '必須エラー
-                FncFncCSV_Data_Set(intLine, 91, strName & "(N)")    '必須エラー
+                FncCSV_Data_Set(intLine, 90, "1")  '必須エラー
+                FncCSV_Data_Set(intLine, 91, strName & "(N)")    '必須エラー
             End If  ' 数字チェック
 
         End If

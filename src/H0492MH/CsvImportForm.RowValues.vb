@@ -10,14 +10,14 @@ Partial Public Class CsvImportForm
 	'
 	'
 	
-	Private Function FncFncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
+	Private Function FncCSV_Data_Set(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
 		
 		Dim strKoume As String
 		Dim intCheck As Integer
 		
 		' The function always returns True. A bad field is recorded only in .mintERR and .mstrErr,
 		' so callers must read those to find errors.
-		FncFncCSV_Data_Set = True
+		FncCSV_Data_Set = True
 		
 		strKoume = ""
 		intCheck = 0
